@@ -1,0 +1,99 @@
+Imports CustomClass.CustomModule
+Imports MySql.Data.MySqlClient
+Imports Xunit
+
+''' <summary>
+''' FL_BACKUP's jobs against the MariaDB server that BACKUP_TEST_SERVER names (by default the test user
+''' on this machine). They share CustomModule's UID and ConString, so they stay in one class.
+''' </summary>
+Public Class BackupTests
+
+    Private ReadOnly Server As String = If(Environment.GetEnvironmentVariable("BACKUP_TEST_SERVER"), "server=localhost;port=3306;user id=backup;password=backup")
+
+    ''' <summary>Runs Sql with Values as @0, @1, ... and gives the rows of its first result.</summary>
+    Private Function Query(ByVal Sql As String, ByVal ParamArray Values As Object()) As List(Of Object())
+        Dim Rows As New List(Of Object())
+        Using Con As New MySqlConnection(Server), Cmd As New MySqlCommand(Sql, Con)
+            For i = 0 To Values.Length - 1
+                Cmd.Parameters.AddWithValue("@" & i, Values(i))
+            Next
+            Con.Open()
+            Using R = Cmd.ExecuteReader()
+                While R.Read()
+                    Dim Row(R.FieldCount - 1) As Object
+                    R.GetValues(Row)
+                    Rows.Add(Row)
+                End While
+            End Using
+        End Using
+        Return Rows
+    End Function
+
+    Private Shared Function Field(ByVal F As FL_BACKUP, ByVal Name As String) As Reflection.FieldInfo
+        Return GetType(FL_BACKUP).GetField(Name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+    End Function
+    ''' <summary>
+    ''' Does what OK_Click does once its file dialog gives FileName, then runs MyDoWork on this thread
+    ''' and one tick of MyTimer.
+    ''' </summary>
+    Private Function Run(ByVal FileName As String, ByVal Restore As Boolean) As FL_BACKUP
+        Dim F As New FL_BACKUP
+        Field(F, "FileName").SetValue(F, FileName)
+        Field(F, "IsRestored").SetValue(F, Restore)
+        Dim Mb As MySqlBackup = Field(F, "Mb").GetValue(F)
+        Using Con As New MySqlConnection(ConString)
+            Con.Open()
+            Mb.ExportInfo.GetTotalRowsBeforeExport = True
+            Mb.Command = New MySqlCommand("", Con)
+            F.MyDoWork(Nothing, Nothing)
+            F.MyTimer(Nothing, Nothing)
+        End Using
+        Return F
+    End Function
+
+    <Fact>
+    Sub RestoreTabIsOnlyForAdmin()
+        For Each User In {"guest", "admin"}
+            UID = User
+            Using F As New FL_BACKUP
+                F.Show()
+                Assert.Equal(User = "admin", F.TC.TabPages.Contains(F.TP2))
+            End Using
+        Next
+    End Sub
+
+    <Fact>
+    Sub BackupWritesAFileThatGivesBackTheRows()
+        Query("DROP DATABASE IF EXISTS backup_test; CREATE DATABASE backup_test; DROP DATABASE IF EXISTS backup_copy; CREATE DATABASE backup_copy;" &
+              "CREATE TABLE backup_test.kinds (id INT PRIMARY KEY, txt VARCHAR(50), num DECIMAL(12,4), dbl DOUBLE, dt DATETIME(6), tm TIME(6), bin VARBINARY(10), nul INT);" &
+              "CREATE TABLE backup_test.notes (id INT PRIMARY KEY, body TEXT, day DATE);" &
+              "INSERT INTO backup_test.kinds VALUES (@0, @1, @2, @3, @4, @5, @6, NULL), (@7, NULL, NULL, NULL, NULL, NULL, @8, NULL);" &
+              "INSERT INTO backup_test.notes VALUES (@0, @9, @10)",
+              1, "It's a \ ""test"" ünïcødé 漢字", 12345678.1234D, 1 / 3, New DateTime(2026, 12, 15, 13, 5, 7, 123).AddTicks(4560),
+              New TimeSpan(-1, -2, -3, -4, -500), New Byte() {0, 39, 92, 34, 255}, 2, New Byte() {}, "line" & vbCrLf & "two;", New Date(2001, 2, 3))
+        ConString = Server & ";database=backup_test"
+        Dim FileName = IO.Path.GetTempFileName()
+        Dim F = Run(FileName, False)
+
+        Using Con As New MySqlConnection(Server & ";database=backup_copy")
+            Con.Open()
+            Call New MySqlScript(Con, IO.File.ReadAllText(FileName)).Execute()
+        End Using
+        For Each Table In {"kinds", "notes"}
+            Assert.Equal(Query("SELECT * FROM backup_test." & Table & " ORDER BY id"), Query("SELECT * FROM backup_copy." & Table & " ORDER BY id"))
+        Next
+        Assert.Equal("Total Tables : 2", F.L_1.Text)
+        Assert.Equal("Total Rows   : 3", F.L_2.Text)
+        Assert.Equal("Current Row Index in All Table : 3 of 3", F.L_6.Text)
+    End Sub
+
+    <Fact>
+    Sub UpdateTableChangesOnlyTheNamedRow()
+        Query("DROP DATABASE IF EXISTS backup_test; CREATE DATABASE backup_test; CREATE TABLE backup_test.t (k VARCHAR(9), n INT, v VARCHAR(9), w INT);" &
+              "INSERT INTO backup_test.t VALUES (@0, @1, @2, @1), (@0, @3, @2, @1), (@4, @3, @2, @1)", "a", 1, "old", 2, "b")
+        ConString = Server & ";database=backup_test"
+        UpdateTable("t", New Object() {"k", "=", "a", "n", "=", 2}, New Object() {"v", "it's", "w", 5})
+        Assert.Equal(New List(Of Object()) From {New Object() {"a", 1, "old", 1}, New Object() {"a", 2, "it's", 5}, New Object() {"b", 2, "old", 1}},
+                     Query("SELECT * FROM backup_test.t ORDER BY k, n"))
+    End Sub
+End Class

@@ -169,9 +169,8 @@ Public Class FL_BACKUP
                 ' other layout gives a wrong name or an exception that the Catch reports.
                 Dim db As String = cons(4).Split("=")(1)
 
-                ' hh is 12-hour with no AM/PM, so restores twelve hours apart on one day, or twice
-                ' in one minute, target the same database name.
-                Dim NewDb As String = Now.ToString("yyyy_MM_dd_hh_mm")
+                ' Two restores in one minute target the same database name.
+                Dim NewDb As String = Now.ToString("yyyy_MM_dd_HH_mm")
 
                 Mb.ImportInfo.TargetDatabase = NewDb
                 Mb.ImportInfo.IgnoreSqlError = True

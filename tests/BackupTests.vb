@@ -96,4 +96,41 @@ Public Class BackupTests
         Assert.Equal(New List(Of Object()) From {New Object() {"a", 1, "old", 1}, New Object() {"a", 2, "it's", 5}, New Object() {"b", 2, "old", 1}},
                      Query("SELECT * FROM backup_test.t ORDER BY k, n"))
     End Sub
+
+    ''' <summary>
+    ''' Restores a file of Sql over ConString's database backup_test, which jallaza.ame_sys_com names.
+    ''' </summary>
+    Private Function Restore(ByVal Sql As String) As FL_BACKUP
+        Query("DROP DATABASE IF EXISTS backup_test; CREATE DATABASE backup_test;" &
+              "DELETE FROM jallaza.ame_sys_com WHERE var_id = @0; INSERT INTO jallaza.ame_sys_com (var_id) VALUES (@0)", "backup_test")
+        ConString = Server & ";database=backup_test"
+        Dim FileName = IO.Path.GetTempFileName()
+        IO.File.WriteAllText(FileName, Sql)
+        Return Run(FileName, True)
+    End Function
+
+    <Fact>
+    Sub RestoreImportsIntoANewDatabaseThatTheMasterNames()
+        Dim Sql = "DROP TABLE IF EXISTS a; CREATE TABLE a (id INT); INSERT INTO a VALUES (1), (2);" & vbLf &
+                  "DROP TABLE IF EXISTS b; CREATE TABLE b (s VARCHAR(9)); INSERT INTO b VALUES ('é');" & vbLf
+        Dim Before = Now
+        Dim F = Restore(Sql)
+        Dim NewDb = ConString.Split(";")(4).Split("=")(1)
+
+        Assert.Equal(Server & ";database=" & NewDb, ConString)
+        Assert.Contains(NewDb, {Before.ToString("yyyy_MM_dd_HH_mm"), Now.ToString("yyyy_MM_dd_HH_mm")})
+        Assert.Equal(New List(Of Object()) From {New Object() {2L, "é"}}, Query("SELECT COUNT(*), MAX(s) FROM `" & NewDb & "`.a, `" & NewDb & "`.b"))
+        Assert.IsType(Of DateTime)(Query("SELECT dat_modify FROM jallaza.ame_sys_com WHERE var_id = @0", NewDb).Single()(0))
+        Assert.Null(CType(Field(F, "Mb").GetValue(F), MySqlBackup).LastError)
+        Assert.EndsWith(" of " & Text.Encoding.UTF8.GetByteCount(Sql), F.TP2_L1.Text)
+    End Sub
+
+    <Fact>
+    Sub RestoreSkipsAFailingStatementAndKeepsItsError()
+        Dim F = Restore("DROP TABLE IF EXISTS c; CREATE TABLE c (id INT); INSERT INTO c VALUES (1); INSERT INTO missing VALUES (1); INSERT INTO c VALUES (2);")
+        Dim NewDb = ConString.Split(";")(4).Split("=")(1)
+
+        Assert.Equal(New List(Of Object()) From {New Object() {1}, New Object() {2}}, Query("SELECT id FROM `" & NewDb & "`.c ORDER BY id"))
+        Assert.Contains("missing", CType(Field(F, "Mb").GetValue(F), MySqlBackup).LastError.Message)
+    End Sub
 End Class

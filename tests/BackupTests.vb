@@ -98,11 +98,12 @@ Public Class BackupTests
     End Sub
 
     ''' <summary>
-    ''' Restores a file of Sql over ConString's database backup_test, which jallaza.ame_sys_com names.
+    ''' Restores a file of Sql over ConString's database backup_test, which jallaza.ame_sys_com names,
+    ''' and no row names this minute's restore yet.
     ''' </summary>
     Private Function Restore(ByVal Sql As String) As FL_BACKUP
         Query("DROP DATABASE IF EXISTS backup_test; CREATE DATABASE backup_test;" &
-              "DELETE FROM jallaza.ame_sys_com WHERE var_id = @0; INSERT INTO jallaza.ame_sys_com (var_id) VALUES (@0)", "backup_test")
+              "DELETE FROM jallaza.ame_sys_com WHERE var_id IN (@0, @1); INSERT INTO jallaza.ame_sys_com (var_id) VALUES (@0)", "backup_test", Now.ToString("yyyy_MM_dd_HH_mm"))
         ConString = Server & ";database=backup_test"
         Dim FileName = IO.Path.GetTempFileName()
         IO.File.WriteAllText(FileName, Sql)

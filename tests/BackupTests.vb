@@ -29,7 +29,7 @@ Public Class BackupTests
         Return Rows
     End Function
 
-    Private Shared Function Field(ByVal F As FL_BACKUP, ByVal Name As String) As Reflection.FieldInfo
+    Private Shared Function Field(ByVal Name As String) As Reflection.FieldInfo
         Return GetType(FL_BACKUP).GetField(Name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
     End Function
     ''' <summary>
@@ -38,9 +38,9 @@ Public Class BackupTests
     ''' </summary>
     Private Function Run(ByVal FileName As String, ByVal Restore As Boolean) As FL_BACKUP
         Dim F As New FL_BACKUP
-        Field(F, "FileName").SetValue(F, FileName)
-        Field(F, "IsRestored").SetValue(F, Restore)
-        Dim Mb As MySqlBackup = Field(F, "Mb").GetValue(F)
+        Field("FileName").SetValue(F, FileName)
+        Field("IsRestored").SetValue(F, Restore)
+        Dim Mb As MySqlBackup = Field("Mb").GetValue(F)
         Using Con As New MySqlConnection(ConString)
             Con.Open()
             Mb.ExportInfo.GetTotalRowsBeforeExport = True
@@ -122,7 +122,7 @@ Public Class BackupTests
         Assert.Contains(NewDb, {Before.ToString("yyyy_MM_dd_HH_mm"), Now.ToString("yyyy_MM_dd_HH_mm")})
         Assert.Equal(New List(Of Object()) From {New Object() {2L, "é"}}, Query("SELECT COUNT(*), MAX(s) FROM `" & NewDb & "`.a, `" & NewDb & "`.b"))
         Assert.IsType(Of DateTime)(Query("SELECT dat_modify FROM jallaza.ame_sys_com WHERE var_id = @0", NewDb).Single()(0))
-        Assert.Null(CType(Field(F, "Mb").GetValue(F), MySqlBackup).LastError)
+        Assert.Null(CType(Field("Mb").GetValue(F), MySqlBackup).LastError)
         Assert.EndsWith(" of " & Text.Encoding.UTF8.GetByteCount(Sql), F.TP2_L1.Text)
     End Sub
 
@@ -132,6 +132,6 @@ Public Class BackupTests
         Dim NewDb = ConString.Split(";")(4).Split("=")(1)
 
         Assert.Equal(New List(Of Object()) From {New Object() {1}, New Object() {2}}, Query("SELECT id FROM `" & NewDb & "`.c ORDER BY id"))
-        Assert.Contains("missing", CType(Field(F, "Mb").GetValue(F), MySqlBackup).LastError.Message)
+        Assert.Contains("missing", CType(Field("Mb").GetValue(F), MySqlBackup).LastError.Message)
     End Sub
 End Class

@@ -52,6 +52,8 @@ Public Class FL_BACKUP
         End If
     End Sub
     Sub OK_Click(ByVal sender As Object, ByVal e As EventArgs) Handles B_OK1.Click, B_OK.Click
+        ' A click while a job runs would replace its connection and find the worker busy.
+        If Bw.IsBusy Then Exit Sub
         If sender Is B_OK Then
 
             Dim SFD As New SaveFileDialog

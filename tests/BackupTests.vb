@@ -88,6 +88,22 @@ Public Class BackupTests
     End Sub
 
     <Fact>
+    Sub AClickWhileAJobRunsStartsNoOther()
+        ConString = Server
+        Using F As New FL_BACKUP, Busy As New ComponentModel.BackgroundWorker, Done As New Threading.ManualResetEvent(False), T As New Windows.Forms.Timer With {.Interval = 100}
+            AddHandler Busy.DoWork, Sub() Done.WaitOne()
+            Field("Bw").SetValue(F, Busy)
+            Busy.RunWorkerAsync()
+            ' Accepts the file dialog, if the click opens one.
+            AddHandler T.Tick, Sub() Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form).Last().AcceptButton?.PerformClick()
+            T.Start()
+            F.Show()
+            F.B_OK.PerformClick()
+            Done.Set()
+        End Using
+    End Sub
+
+    <Fact>
     Sub UpdateTableChangesOnlyTheNamedRow()
         Query("DROP DATABASE IF EXISTS backup_test; CREATE DATABASE backup_test; CREATE TABLE backup_test.t (k VARCHAR(9), n INT, v VARCHAR(9), w INT);" &
               "INSERT INTO backup_test.t VALUES (@0, @1, @2, @1), (@0, @3, @2, @1), (@4, @3, @2, @1)", "a", 1, "old", 2, "b")

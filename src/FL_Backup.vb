@@ -171,8 +171,8 @@ Public Class FL_BACKUP
                 ' other layout gives a wrong name or an exception that the Catch reports.
                 Dim db As String = cons(4).Split("=")(1)
 
-                ' Two restores in one minute target the same database name.
-                Dim NewDb As String = Now.ToString("yyyy_MM_dd_HH_mm")
+                ' Named to the second, so restores in one minute get databases of their own.
+                Dim NewDb As String = Now.ToString("yyyy_MM_dd_HH_mm_ss")
 
                 Mb.ImportInfo.TargetDatabase = NewDb
                 Mb.ImportInfo.IgnoreSqlError = True

@@ -114,12 +114,13 @@ Public Class BackupTests
     End Sub
 
     ''' <summary>
-    ''' Restores a file of Sql over ConString's database backup_test, which jallaza.ame_sys_com names,
-    ''' and no row names this minute's restore yet.
+    ''' Restores a file of Sql over ConString's database backup_test, which jallaza.ame_sys_com names.
+    ''' It waits a second first, as restores are named to the second and a user's come seconds apart.
     ''' </summary>
     Private Function Restore(ByVal Sql As String) As FL_BACKUP
+        Threading.Thread.Sleep(1000)
         Query("DROP DATABASE IF EXISTS backup_test; CREATE DATABASE backup_test;" &
-              "DELETE FROM jallaza.ame_sys_com WHERE var_id IN (@0, @1); INSERT INTO jallaza.ame_sys_com (var_id) VALUES (@0)", "backup_test", Now.ToString("yyyy_MM_dd_HH_mm"))
+              "DELETE FROM jallaza.ame_sys_com WHERE var_id = @0; INSERT INTO jallaza.ame_sys_com (var_id) VALUES (@0)", "backup_test")
         ConString = Server & ";database=backup_test"
         Dim FileName = IO.Path.GetTempFileName()
         IO.File.WriteAllText(FileName, Sql)
@@ -135,11 +136,16 @@ Public Class BackupTests
         Dim NewDb = ConString.Split(";")(4).Split("=")(1)
 
         Assert.Equal(Server & ";database=" & NewDb, ConString)
-        Assert.Contains(NewDb, {Before.ToString("yyyy_MM_dd_HH_mm"), Now.ToString("yyyy_MM_dd_HH_mm")})
+        Assert.InRange(Date.ParseExact(NewDb, "yyyy_MM_dd_HH_mm_ss", Nothing), Before.AddSeconds(-1), Now)
         Assert.Equal(New List(Of Object()) From {New Object() {2L, "é"}}, Query("SELECT COUNT(*), MAX(s) FROM `" & NewDb & "`.a, `" & NewDb & "`.b"))
         Assert.IsType(Of DateTime)(Query("SELECT dat_modify FROM jallaza.ame_sys_com WHERE var_id = @0", NewDb).Single()(0))
         Assert.Null(CType(Field("Mb").GetValue(F), MySqlBackup).LastError)
         Assert.EndsWith(" of " & Text.Encoding.UTF8.GetByteCount(Sql), F.TP2_L1.Text)
+
+        ' A second restore in the same minute leaves the first one's database as it was.
+        Restore("CREATE TABLE d (id INT);")
+        Assert.NotEqual(NewDb, ConString.Split(";")(4).Split("=")(1))
+        Assert.Equal(New List(Of Object()) From {New Object() {"a"}, New Object() {"b"}}, Query("SHOW TABLES FROM `" & NewDb & "`"))
     End Sub
 
     <Fact>

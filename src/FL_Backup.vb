@@ -195,13 +195,13 @@ Public Class FL_BACKUP
             ' call.
             MyCloseConnection()
             MsgBox(ex.Message, vbCritical + vbOKOnly, AppMsg)
+            Throw
         End Try
     End Sub
     Sub MyRunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs)
         MyCloseConnection()
-        ' MyDoWork catches its own exceptions, so e.Error stays empty and only Mb.LastError is
-        ' checked.
-        If IsNothing(Mb.LastError) Then
+        ' MyDoWork shows and rethrows its exceptions, so a failure is in e.Error or Mb.LastError.
+        If IsNothing(Mb.LastError) AndAlso IsNothing(e.Error) Then
             If IsRestored Then
                 TP2_PRO1.Value = TP2_PRO1.Maximum
                 Refresh()
@@ -212,7 +212,7 @@ Public Class FL_BACKUP
                 MsgBox("Backup Data Completed.", vbInformation + vbOKOnly, AppMsg)
             End If
         Else
-            MsgBox(If(IsRestored, "Restore", "Backup") & " with error(s)." & vbNewLine + vbNewLine & Mb.LastError.ToString, vbCritical + vbOKOnly, AppMsg)
+            MsgBox(If(IsRestored, "Restore", "Backup") & " with error(s)." & vbNewLine + vbNewLine & If(Mb.LastError, e.Error).ToString, vbCritical + vbOKOnly, AppMsg)
         End If
         DialogResult = Windows.Forms.DialogResult.OK
         T1.Stop()

@@ -139,18 +139,18 @@ Public Class FL_BACKUP
             TP2_L1.Text = "Processed Bytes : " & TP2_PRO1.Value & " of " & TP2_PRO1.Maximum
         Else
             PRO1.Maximum = TotalTable
-            If CurTableIndex <= TotalTable Then
+            If CurTableIndex <= PRO1.Maximum Then
                 PRO1.Value = CurTableIndex
             End If
 
             PRO2.Maximum = TotalRowInCurTable
-            If CurRowInCurTable <= TotalRowInCurTable Then
+            If CurRowInCurTable <= PRO2.Maximum Then
                 PRO2.Value = CurRowInCurTable
             End If
 
             PRO3.Maximum = TotalRowInAllTables
             ' Late-bound comparison, because the value is stored as Object.
-            If CurRowInAllTables <= TotalRowInAllTables Then
+            If CurRowInAllTables <= PRO3.Maximum Then
                 PRO3.Value = CInt(CurRowInAllTables)
             End If
 

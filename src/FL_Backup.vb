@@ -12,7 +12,7 @@ Public Class FL_BACKUP
     Private CurBytes As Int32 = 0
     Private TotalBytes As Int32 = 0
 
-    Private CurRowInAllTables As Object = 0
+    Private CurRowInAllTables As Int32 = 0
     Private CurRowInCurTable As Int32 = 0
     Private CurTableIndex As Int32 = 0
     Private TotalRowInAllTables As Int32 = 0
@@ -149,9 +149,8 @@ Public Class FL_BACKUP
             End If
 
             PRO3.Maximum = TotalRowInAllTables
-            ' Late-bound comparison, because the value is stored as Object.
             If CurRowInAllTables <= PRO3.Maximum Then
-                PRO3.Value = CInt(CurRowInAllTables)
+                PRO3.Value = CurRowInAllTables
             End If
 
             L_1.Text = "Total Tables : " & TotalTable
